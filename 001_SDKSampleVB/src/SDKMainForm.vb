@@ -8,9 +8,6 @@ Public Class SDKMainForm
 #Region "Variables"
     Private m_bmpInitialization As Bitmap
     Private m_iCaptureCount As Integer = 0
-    Private m_raw1 As IntPtr
-    Private m_raw2 As IntPtr
-    Private m_raw3 As IntPtr = Nothing
     Private m_bmp1 As Bitmap
     Private m_bmp2 As Bitmap
     Private m_bmp3 As Bitmap
@@ -72,11 +69,6 @@ Public Class SDKMainForm
         ' ReDim takes an upper bound, so this gives 304129 bytes, one more than the 864 * 352 =
         ' 304128 that a 288x352 24bpp bitmap needs.
         ReDim buf1(304128)
-        ' Each preview slot has its own unmanaged buffer because CreateBitmap wraps a bitmap
-        ' around this memory instead of copying it.
-        m_raw1 = Marshal.AllocHGlobal(buf1.GetLength(0))
-        m_raw2 = Marshal.AllocHGlobal(buf1.GetLength(0))
-        m_raw3 = Marshal.AllocHGlobal(buf1.GetLength(0))
         btIdentify.Enabled = False
 
         'Create initialization image.
@@ -265,7 +257,7 @@ Public Class SDKMainForm
 
     End Sub
 
-    Private Function CreateBitmap(ByVal tmpImage As Byte(), ByVal rawData As IntPtr) As Bitmap
+    Private Function CreateBitmap(ByVal tmpImage As Byte()) As Bitmap
         Dim i As Integer = 0
         Dim j As Integer = 0
 
@@ -282,7 +274,7 @@ Public Class SDKMainForm
                 qq = ((Image_Height * i) + j)
                 m = 0
                 Do While (m <= 2)
-                    p = ((Image_Width * ((Image_Height - 1) - j)) + ((Image_Width - 1) - i) + m)
+                    p = 3 * ((Image_Width * ((Image_Height - 1) - j)) + ((Image_Width - 1) - i)) + m
                     ' Not on a Byte inverts it (255 - value), so a 0 becomes 255 and a 200 becomes
                     ' 55. The target index runs j and i backwards, which flips the image both
                     ' vertically and horizontally.
@@ -294,12 +286,14 @@ Public Class SDKMainForm
             j += 1
         Loop
 
-        Marshal.Copy(buf1, 0, rawData, buf1.GetLength(0))
-
         ' The stride of 864 is 288 pixels times 3 bytes for 24bpp, and it is a multiple of 4 as
-        ' GDI+ requires. This constructor does not copy the pixels, so rawData must stay allocated
-        ' and unchanged for as long as the returned bitmap is shown.
-        Return New Bitmap(Image_Width, Image_Height, 864, System.Drawing.Imaging.PixelFormat.Format24bppRgb, rawData)
+        ' GDI+ requires. The pixels are copied into the Bitmap's own memory, since a 24bpp Bitmap
+        ' drawn straight from unmanaged memory does not show under Mono's libgdiplus.
+        Dim bitmap As New Bitmap(Image_Width, Image_Height, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
+        Dim bits As System.Drawing.Imaging.BitmapData = bitmap.LockBits(New Rectangle(0, 0, Image_Width, Image_Height), System.Drawing.Imaging.ImageLockMode.WriteOnly, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
+        Marshal.Copy(buf1, 0, bits.Scan0, 864 * Image_Height)
+        bitmap.UnlockBits(bits)
+        Return bitmap
     End Function
 
     Private Sub bioNetACSEnroll_CaptureEnd(ByVal index As Integer, ByVal tmpImage As Byte()) Handles bioNetACSEnroll.CaptureEnd
@@ -309,12 +303,11 @@ Public Class SDKMainForm
             Case 1
                 dbImg1 = New Byte(tmpImage.GetLength(0) - 1) {}
                 Array.Copy(tmpImage, dbImg1, tmpImage.GetLength(0))
-                ' The old bitmap is disposed before the new one is built on the same unmanaged
-                ' buffer, which CreateBitmap overwrites.
+                ' The old bitmap is disposed before the new one takes its place.
                 If Not (m_bmp1 Is Nothing) Then
                     m_bmp1.Dispose()
                 End If
-                m_bmp1 = CreateBitmap(tmpImage, m_raw1)
+                m_bmp1 = CreateBitmap(tmpImage)
                 ptImage1.Image = m_bmp1
                 ptImage1.Refresh()
             Case 2
@@ -323,7 +316,7 @@ Public Class SDKMainForm
                 If Not (m_bmp2 Is Nothing) Then
                     m_bmp2.Dispose()
                 End If
-                m_bmp2 = CreateBitmap(tmpImage, m_raw2)
+                m_bmp2 = CreateBitmap(tmpImage)
                 ptImage2.Image = m_bmp2
                 ptImage2.Refresh()
             Case Else
@@ -332,7 +325,7 @@ Public Class SDKMainForm
                 If Not (m_bmp3 Is Nothing) Then
                     m_bmp3.Dispose()
                 End If
-                m_bmp3 = CreateBitmap(tmpImage, m_raw3)
+                m_bmp3 = CreateBitmap(tmpImage)
                 ptImage3.Image = m_bmp3
                 ptImage3.Refresh()
 
@@ -374,9 +367,9 @@ Public Class SDKMainForm
         Dim dr As DataRow = TryCast(gridRow.Tag, DataRow)
         ' If a grid row has no DataRow in its Tag, the previews are left as they are.
         If (Not (dr Is Nothing)) Then
-            ptImage1.Image = CreateBitmap(CType(dr("Image1"), Byte()), m_raw1)
-            ptImage2.Image = CreateBitmap(CType(dr("Image2"), Byte()), m_raw2)
-            ptImage3.Image = CreateBitmap(CType(dr("Image3"), Byte()), m_raw3)
+            ptImage1.Image = CreateBitmap(CType(dr("Image1"), Byte()))
+            ptImage2.Image = CreateBitmap(CType(dr("Image2"), Byte()))
+            ptImage3.Image = CreateBitmap(CType(dr("Image3"), Byte()))
         End If
     End Sub
 
@@ -577,9 +570,9 @@ Public Class SDKMainForm
 
                     '// for each grid row, remove row and data row object
                     '// from dgSavedData.Rows and fpTable.Rows.
-                    Dim gridRow As DataGridViewRow
-                    For Each gridRow In dgSavedData.Rows()
-
+                    '// The rows are walked last first, so each removal leaves the rows still to visit in place.
+                    For i As Integer = dgSavedData.Rows.Count - 1 To 0 Step -1
+                        Dim gridRow As DataGridViewRow = dgSavedData.Rows(i)
                         '// Get the data row object from the grid row's tag property.
                         Dim dr As DataRow = TryCast(gridRow.Tag, DataRow)
 
@@ -587,24 +580,7 @@ Public Class SDKMainForm
                             fpTable.Rows.Remove(dr)
                             dgSavedData.Rows.Remove(gridRow)
                         End If
-                    Next gridRow
-
-                    '// this seems redundant, but it is not.
-                    '// after row is removed, dgSavedData.Rows.Remove(gridRow)
-                    '// internal records are changed. the only way I know to check
-                    '// that dgSavedData is empty is to run through the collection again.
-                    '// if it's empty, then we should not get any return values
-                    '// in this loop.
-                    For Each gridRow In dgSavedData.Rows()
-
-                        '// Get the data row object from the grid row's tag property.
-                        Dim dr As DataRow = TryCast(gridRow.Tag, DataRow)
-
-                        If (Not (dr Is Nothing)) Then
-                            fpTable.Rows.Remove(dr)
-                            dgSavedData.Rows.Remove(gridRow)
-                        End If
-                    Next gridRow
+                    Next i
                     dataChanged = True
                 End If
         End Select

@@ -19,7 +19,6 @@ Namespace BioNetACSLib
         Dim m_CheckBlink As Boolean = False
 
         Dim m_bmp As Bitmap
-        Dim pBitmapBuffer As IntPtr
         Dim buf() As Byte
 
         ''' <summary>
@@ -66,9 +65,9 @@ Namespace BioNetACSLib
                     row = Image_Height * srcW + srcH
                     If row < raw.Length Then
                         For j As Integer = 0 To 2 Step 1
-                            ' The target mirrors both axes. raw(0) (x = 0, y = 0) lands at 288 *
-                            ' 351 + 287.
-                            col = Image_Width * (Image_Height - 1 - srcH) + (Image_Width - 1 - srcW) + j
+                            ' The target mirrors both axes. raw(0) (x = 0, y = 0) lands at pixel 288 *
+                            ' 351 + 287, whose three bytes start at 3 times that.
+                            col = 3 * (Image_Width * (Image_Height - 1 - srcH) + (Image_Width - 1 - srcW)) + j
                             buf(col) = CType(Not raw(row), Byte)
                         Next
                     End If
@@ -76,18 +75,17 @@ Namespace BioNetACSLib
             Next
 
 
-            ' The Bitmap draws straight from pBitmapBuffer, so that block must outlive it. It is
-            ' allocated once on the first call and reused afterwards. The old bitmap is disposed
-            ' before the block is overwritten.
             If Not m_bmp Is Nothing Then
                 m_bmp.Dispose()
-            Else
-                pBitmapBuffer = Marshal.AllocHGlobal(buf.GetLength(0))
             End If
 
-            Marshal.Copy(buf, 0, pBitmapBuffer, buf.GetLength(0))
-            ' The stride is 288 * 3 = 864 bytes per row of 24-bit pixels.
-            m_bmp = New System.Drawing.Bitmap(Image_Width, Image_Height, 288 * 3, Imaging.PixelFormat.Format24bppRgb, pBitmapBuffer)
+            ' The pixels are copied into the Bitmap's own memory (a Bitmap drawn straight from
+            ' unmanaged memory in 24-bit format does not show under Mono's libgdiplus). The stride
+            ' is 288 * 3 = 864 bytes per row of 24-bit pixels.
+            m_bmp = New System.Drawing.Bitmap(Image_Width, Image_Height, Imaging.PixelFormat.Format24bppRgb)
+            Dim bits As Imaging.BitmapData = m_bmp.LockBits(New Rectangle(0, 0, Image_Width, Image_Height), Imaging.ImageLockMode.WriteOnly, Imaging.PixelFormat.Format24bppRgb)
+            Marshal.Copy(buf, 0, bits.Scan0, 288 * 3 * Image_Height)
+            m_bmp.UnlockBits(bits)
 
             Me.pbImage.Image = m_bmp
 

@@ -1,4 +1,4 @@
-Namespace FenmeTraACSLib
+Namespace BioNetACSLib
 Public Delegate Sub Event_CaptureEnd(ByVal index As Integer, ByVal tmpImage As Byte())
 Public Delegate Sub Event_CaptureStart(ByVal beginIndex As Integer)
 Public Delegate Sub Event_EnrollEnd(ByVal captureImageCount As Integer, ByVal resultFeatureCount As Integer)
@@ -8,7 +8,7 @@ Public Delegate Sub Event_EnrollStart()
 ''' Each Fire_ member takes the same parameters as its matching event, so code holding only the
 ''' interface can have those events raised.
 ''' </summary>
-Public Interface IFenmeTraACS
+Public Interface IBioNetACS
 
     Event CaptureStart(ByVal beginIndex As Integer)
     Event EnrollStart()
