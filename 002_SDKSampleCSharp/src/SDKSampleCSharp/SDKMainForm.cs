@@ -357,18 +357,14 @@ namespace SDKSampleCSharp
                 rawData[iRawIndex++] = regularRaw[i];
             }
 
-            unsafe
-            {
-                fixed (byte* pRawData = rawData)
-                {
-                    IntPtr ptrData = new IntPtr(pRawData);
-                    // Stride 864 is 288 pixels × 3 bytes, a multiple of 4 as GDI+ requires. This
-                    // constructor draws from rawData in place instead of copying it, so the buffer
-                    // has to stay alive and unchanged while the bitmap is shown. That is why the
-                    // buffers are long-lived fields.
-                    return new Bitmap(288, 352, 864, PixelFormat.Format24bppRgb, ptrData);
-                }
-            }
+            // Stride 864 is 288 pixels × 3 bytes, a multiple of 4 as GDI+ requires. The pixels are
+            // copied into the bitmap's own memory, since a 24bpp bitmap drawn straight from the
+            // buffer does not show under Mono's libgdiplus.
+            Bitmap bitmap = new Bitmap(288, 352, PixelFormat.Format24bppRgb);
+            BitmapData bits = bitmap.LockBits(new Rectangle(0, 0, 288, 352), ImageLockMode.WriteOnly, PixelFormat.Format24bppRgb);
+            System.Runtime.InteropServices.Marshal.Copy(rawData, 0, bits.Scan0, 864 * 352);
+            bitmap.UnlockBits(bits);
+            return bitmap;
         }
 
         private void bioNetACSEnroll_CaptureEnd(int index, byte[] tmpImage)

@@ -5,6 +5,8 @@ namespace iScannerInterface
 	using System.ComponentModel;
 	using System.Windows.Forms;
     using System.Diagnostics;
+    using System.Drawing.Imaging;
+    using System.Runtime.InteropServices;
 
     public partial class BioNetACS : System.Windows.Forms.UserControl, IBioNetACS
     {
@@ -348,6 +350,41 @@ namespace iScannerInterface
 
         public void SaveImage()
         {
+        }
+
+        /// <summary>
+        /// Shows the raw image (352 samples a column, both axes mirrored) upright in pbImage, each
+        /// sample inverted, and repaints at once, since _Capture keeps the UI thread busy.
+        /// </summary>
+        private void _LoadImage(byte[] raw)
+        {
+            for (int x = 0; x < 288; x++)
+            {
+                for (int y = 0; y < 352; y++)
+                {
+                    for (int j = 0; j < 3; j++)
+                    {
+                        buf[287 - x, 351 - y, j] = (byte)~raw[352 * x + y];
+                    }
+                }
+            }
+            if (m_bmp != null)
+                m_bmp.Dispose();
+            m_bmp = new Bitmap(288, 352, PixelFormat.Format24bppRgb);
+            BitmapData bits = m_bmp.LockBits(new Rectangle(0, 0, 288, 352), ImageLockMode.WriteOnly, PixelFormat.Format24bppRgb);
+            for (int y = 0; y < 352; y++)
+            {
+                for (int x = 0; x < 288; x++)
+                {
+                    for (int j = 0; j < 3; j++)
+                    {
+                        Marshal.WriteByte(bits.Scan0, bits.Stride * y + 3 * x + j, buf[x, y, j]);
+                    }
+                }
+            }
+            m_bmp.UnlockBits(bits);
+            pbImage.Image = m_bmp;
+            Refresh();
         }
 
         /// <summary>
