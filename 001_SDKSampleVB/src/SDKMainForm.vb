@@ -556,7 +556,7 @@ Public Class SDKMainForm
                         '// Delete data row from the data table in the dataset.
                         '// Delete grid row from the DataGridView
                         If result Then
-                            fpTable.Rows.Remove(dr)
+                            dr.Delete()
                             dgSavedData.Rows.Remove(gridRow)
                             dataChanged = True
                         End If
@@ -577,7 +577,7 @@ Public Class SDKMainForm
                         Dim dr As DataRow = TryCast(gridRow.Tag, DataRow)
 
                         If (Not (dr Is Nothing)) Then
-                            fpTable.Rows.Remove(dr)
+                            dr.Delete()
                             dgSavedData.Rows.Remove(gridRow)
                         End If
                     Next i

@@ -1,3 +1,4 @@
+Imports System.Data.SqlClient
 Imports System.Drawing
 Imports System.Reflection
 Imports SDKSampleVB
@@ -245,6 +246,43 @@ Public Class SDKMainFormTests
         Assert.Equal("Fingerprint found as # 00001.", form.lbMessage.Text)
         Assert.DoesNotContain("LED", withoutLeds)
         Assert.DoesNotContain("TOUCH on", withoutLeds)
+    End Sub
+
+    Private Sub UseSqlDatabase()
+        ' The stand-in the test run starts (see the Makefile).
+        Global.SDKSampleVB.My.MySettings.Default("FPSDKDataSetConnectionString") = "Data Source=127.0.0.1,14331;Initial Catalog=FPSDK;User ID=sdk;Password=sdk"
+        Global.SDKSampleVB.My.MySettings.Default.DataStorageValue = "SQLdatabase"
+        Using connection As New SqlConnection(Global.SDKSampleVB.My.MySettings.Default.FPSDKDataSetConnectionString)
+            connection.Open()
+            Call New SqlCommand("DELETE FROM Fingerprints", connection).ExecuteNonQuery()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SqlDatabase_KeepsEnrolledPrintsAcrossRestarts_UntilDeleted()
+        UseSqlDatabase()
+        Touch(sensor, "whorl", "whorl", "whorl", "whorl")
+        Start().btEnrollNew.PerformClick()
+        Dim restarted As SDKMainForm = Start()
+        Assert.Equal({"00001"}, Listed(restarted))
+        restarted.btIdentify.PerformClick()
+        Assert.Equal("Fingerprint found as # 00001.", restarted.lbMessage.Text)
+
+        Answering(DialogResult.Yes, Sub() Choose(restarted, restarted.toolStripMenuDelAll))
+        Assert.Empty(Listed(Start()))
+    End Sub
+
+    <Fact>
+    Public Sub SqlDatabase_RefusedSave_IsReported()
+        UseSqlDatabase()
+        Touch(sensor, "whorl", "whorl", "whorl", "arch", "arch", "arch")
+        Dim first As SDKMainForm = Start()
+        Dim second As SDKMainForm = Start()
+        first.btEnrollNew.PerformClick()
+        Dim shown As List(Of String) = Answering(DialogResult.OK, Sub() second.btEnrollNew.PerformClick())
+
+        Assert.StartsWith("Error saving data: ", Assert.Single(shown))
+        Assert.Equal({"00001"}, Listed(Start()))
     End Sub
 
     <Fact>

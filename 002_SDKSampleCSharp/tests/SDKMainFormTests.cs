@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Data.SqlClient;
 using System.Drawing;
 using System.IO;
 using System.Linq;
@@ -261,6 +262,47 @@ namespace SDKSampleCSharp.Tests
             Assert.Equal("Fingerprint found as # 00001.", Message(form));
             Assert.DoesNotContain("LED", withoutLeds);
             Assert.DoesNotContain("TOUCH on", withoutLeds);
+        }
+
+        private static void UseSqlDatabase()
+        {
+            // The stand-in the test run starts (see the Makefile).
+            Properties.Settings.Default["FPSDKDataSetConnectionString"] = "Data Source=127.0.0.1,14331;Initial Catalog=FPSDK;User ID=sdk;Password=sdk";
+            Properties.Settings.Default.DataStorageValue = "SQLdatabase";
+            using (var connection = new SqlConnection(Properties.Settings.Default.FPSDKDataSetConnectionString))
+            {
+                connection.Open();
+                new SqlCommand("DELETE FROM Fingerprints", connection).ExecuteNonQuery();
+            }
+        }
+
+        [Fact]
+        public void SqlDatabase_KeepsEnrolledPrintsAcrossRestarts_UntilDeleted()
+        {
+            UseSqlDatabase();
+            Touch(sensor, "whorl", "whorl", "whorl", "whorl");
+            Press(Start(), "btEnrollNew");
+            SDKMainForm restarted = Start();
+            Assert.Equal(new[] { "00001" }, Listed(restarted));
+            Press(restarted, "btIdentify");
+            Assert.Equal("Fingerprint found as # 00001.", Message(restarted));
+
+            Answering(DialogResult.Yes, () => Choose(restarted, "toolStripMenuDelAll"));
+            Assert.Empty(Listed(Start()));
+        }
+
+        [Fact]
+        public void SqlDatabase_RefusedSave_IsReported()
+        {
+            UseSqlDatabase();
+            Touch(sensor, "whorl", "whorl", "whorl", "arch", "arch", "arch");
+            SDKMainForm first = Start();
+            SDKMainForm second = Start();
+            Press(first, "btEnrollNew");
+            List<string> shown = Answering(DialogResult.OK, () => Press(second, "btEnrollNew"));
+
+            Assert.StartsWith("Error saving data: ", Assert.Single(shown));
+            Assert.Equal(new[] { "00001" }, Listed(Start()));
         }
 
         [Fact]

@@ -545,7 +545,7 @@ namespace SDKSampleCSharp
                             {
                                 // The data row is removed before its grid row, while the grid
                                 // row's Tag still points to it.
-                                fpTable.Rows.Remove(printRecord);
+                                printRecord.Delete();
                                 dgSavedData.Rows.Remove(curGridRow);
 
                                 saveRequired = true;
@@ -565,7 +565,7 @@ namespace SDKSampleCSharp
                             var printRecord = dgRow.Tag as DataRow;
                             if (printRecord != null)
                             {
-                                fpTable.Rows.Remove(printRecord);
+                                printRecord.Delete();
                                 dgSavedData.Rows.Remove(dgRow);
                             }
                         }
