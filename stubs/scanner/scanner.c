@@ -269,9 +269,11 @@ int _Enroll_SingleTemplate(const unsigned char *img0, const unsigned char *img1,
 }
 
 /*
- * The first template, the first touch's feature that best fits the others, takes slot 3; the
- * second, the better of the fourth and fifth touches, takes its own slot (4 or 5). It fails
- * when a new touch is blank or the second template matches fewer than two other touches.
+ * The second template, the feature of the fourth or fifth touch that agrees better with the other
+ * new touches, keeps its own slot (4 or 5); the first, the feature of the first three touches that
+ * agrees best with it, takes slot 3, so the result 34 or 35 names the second template's slot as
+ * its units and modulo 6, the slot the caller stores. It fails when a new touch is blank or the
+ * second template matches fewer than two other touches.
  */
 int _Enroll_MultiTemplate(const unsigned char *feat0, const unsigned char *feat1, const unsigned char *feat2,
                           const unsigned char *img3, const unsigned char *img4, const unsigned char *img5,
