@@ -115,11 +115,8 @@ def rpc_call(payload):
     """The statement and its named parameters of an sp_executesql call."""
     reader = Reader(payload)
     skip_headers(reader)
-    if reader.unpack('<H') == 0xFFFF:
-        reader.take(2)
-    else:
-        reader.pos -= 2
-        reader.take(2 * reader.unpack('<H'))
+    length = reader.unpack('<H')
+    reader.take(2 if length == 0xFFFF else 2 * length)
     reader.take(2)
     values = []
     while reader.pos < len(reader.data):

@@ -358,16 +358,7 @@ namespace iScannerInterface
         /// </summary>
         private void _LoadImage(byte[] raw)
         {
-            for (int x = 0; x < 288; x++)
-            {
-                for (int y = 0; y < 352; y++)
-                {
-                    for (int j = 0; j < 3; j++)
-                    {
-                        buf[287 - x, 351 - y, j] = (byte)~raw[352 * x + y];
-                    }
-                }
-            }
+            byte[] upright = BioNetACSLib.BioNetACSDLL._RotateImage(raw, true);
             if (m_bmp != null)
                 m_bmp.Dispose();
             m_bmp = new Bitmap(288, 352, PixelFormat.Format24bppRgb);
@@ -378,6 +369,7 @@ namespace iScannerInterface
                 {
                     for (int j = 0; j < 3; j++)
                     {
+                        buf[x, y, j] = upright[288 * y + x];
                         Marshal.WriteByte(bits.Scan0, bits.Stride * y + 3 * x + j, buf[x, y, j]);
                     }
                 }
