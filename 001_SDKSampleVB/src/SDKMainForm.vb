@@ -409,6 +409,9 @@ Public Class SDKMainForm
             My.Settings.ShouldUpgrade = False
         End If
 
+        ' Mono saves a user setting never assigned in the run as empty, so the default storage
+        ' would be lost at Exit (My.Application saves the settings); assigned, it is saved as it is.
+        My.Settings.DataStorageValue = My.Settings.DataStorageValue
         strDataStorageValue = My.Settings.DataStorageValue
     End Sub
 

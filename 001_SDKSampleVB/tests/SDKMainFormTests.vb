@@ -286,6 +286,30 @@ Public Class SDKMainFormTests
     End Sub
 
     <Fact>
+    Public Sub DefaultStorage_LastsAcrossExitAndStart()
+        SaveRows(1)
+        Dim settings As FieldInfo = GetType(Global.SDKSampleVB.My.MySettings).GetField("defaultInstance", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim before As Object = settings.GetValue(Nothing)
+        ' No saved settings yet: Mono keeps them under XDG_DATA_HOME. Each start reads them afresh.
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(Path.GetTempPath(), "settings-" & Guid.NewGuid().ToString("N")))
+        Try
+            settings.SetValue(Nothing, New Global.SDKSampleVB.My.MySettings())
+            Start()
+            ' What My.Application does at shutdown.
+            Global.SDKSampleVB.My.MySettings.Default.Save()
+            settings.SetValue(Nothing, New Global.SDKSampleVB.My.MySettings())
+            Dim restarted As SDKMainForm = Nothing
+            Dim shown As List(Of String) = Answering(DialogResult.OK, Sub() restarted = Start())
+
+            Assert.Empty(shown)
+            Assert.Equal({"00001"}, Listed(restarted))
+        Finally
+            Environment.SetEnvironmentVariable("XDG_DATA_HOME", Nothing)
+            settings.SetValue(Nothing, before)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Exit_ClosesTheProgram()
         Dim form As SDKMainForm = Start()
         form.btnExit.PerformClick()
