@@ -81,8 +81,8 @@ Public Partial Class SDKDataConfigForm
     ''' <param name="sender">button btnSave</param>
     ''' <param name="e">Standard EventArgs which does not carry any specific event data.</param>
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        ' Stays empty when the placeholder is chosen; the constructor maps an empty value back to
-        ' index 0.
+        ' With the placeholder chosen, the error is shown and the form stays open with the saved
+        ' choice unchanged.
         Dim strNewDataStorageValue As String = ""
         ' Matches the displayed item text and translates it to the stored key without a space.
         Select Case comboDataStorage.Text
@@ -92,6 +92,7 @@ Public Partial Class SDKDataConfigForm
                 strNewDataStorageValue = "XMLfile"
             Case Else
                 MessageBox.Show("Application Error: Valid values are ""SQLdatabase"" and ""XMLfile")
+                Return
         End Select
 
         ' update settings

@@ -367,9 +367,17 @@ Public Class SDKMainForm
         Dim dr As DataRow = TryCast(gridRow.Tag, DataRow)
         ' If a grid row has no DataRow in its Tag, the previews are left as they are.
         If (Not (dr Is Nothing)) Then
-            ptImage1.Image = CreateBitmap(CType(dr("Image1"), Byte()))
-            ptImage2.Image = CreateBitmap(CType(dr("Image2"), Byte()))
-            ptImage3.Image = CreateBitmap(CType(dr("Image3"), Byte()))
+            ' As in CaptureEnd, each preview is kept in m_bmp1 to m_bmp3 and the one it replaces
+            ' is disposed.
+            If Not (m_bmp1 Is Nothing) Then m_bmp1.Dispose()
+            If Not (m_bmp2 Is Nothing) Then m_bmp2.Dispose()
+            If Not (m_bmp3 Is Nothing) Then m_bmp3.Dispose()
+            m_bmp1 = CreateBitmap(CType(dr("Image1"), Byte()))
+            m_bmp2 = CreateBitmap(CType(dr("Image2"), Byte()))
+            m_bmp3 = CreateBitmap(CType(dr("Image3"), Byte()))
+            ptImage1.Image = m_bmp1
+            ptImage2.Image = m_bmp2
+            ptImage3.Image = m_bmp3
         End If
     End Sub
 

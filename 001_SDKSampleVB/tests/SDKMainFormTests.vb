@@ -120,12 +120,16 @@ Public Class SDKMainFormTests
 
     <Fact>
     Public Sub EnrollNew_WithoutScanner_ReportsTheFailure()
-        Environment.SetEnvironmentVariable("FINGER_SENSOR_DIR", Nothing)
+        Touch(sensor, "whorl", "whorl", "whorl")
         Dim form As SDKMainForm = Start()
+        form.btEnrollNew.PerformClick()
+        Answering(DialogResult.Yes, Sub() Choose(form, form.toolStripMenuDelAll))
+        Environment.SetEnvironmentVariable("FINGER_SENSOR_DIR", Nothing)
         Dim shown As List(Of String) = Answering(DialogResult.OK, Sub() form.btEnrollNew.PerformClick())
 
         Assert.Contains("Failed to connect to USB scanner.", shown)
         Assert.Equal("Fingerprint capture failed.", form.lbMessage.Text)
+        Assert.Empty(Listed(form))
     End Sub
 
     <Fact>
@@ -141,6 +145,9 @@ Public Class SDKMainFormTests
         AssertShows(form.ptImage1.Image, 3)
         AssertShows(form.ptImage3.Image, 5)
         AssertShows(form.bioNetACSIdentify.pbImage.Image, 6)
+        ' No finger on the sensor.
+        form.btIdentify.PerformClick()
+        Assert.Equal("Fingerprint not found.", form.lbMessage.Text)
         Touch(sensor, "whorl")
         form.btIdentify.PerformClick()
         Assert.Equal("Fingerprint not found.", form.lbMessage.Text)
@@ -261,13 +268,19 @@ Public Class SDKMainFormTests
     <Fact>
     Public Sub SqlDatabase_KeepsEnrolledPrintsAcrossRestarts_UntilDeleted()
         UseSqlDatabase()
-        Touch(sensor, "whorl", "whorl", "whorl", "whorl")
-        Start().btEnrollNew.PerformClick()
+        Touch(sensor, "whorl", "whorl", "whorl", "arch", "arch", "arch", "whorl")
+        Dim form As SDKMainForm = Start()
+        form.btEnrollNew.PerformClick()
+        form.btEnrollNew.PerformClick()
         Dim restarted As SDKMainForm = Start()
-        Assert.Equal({"00001"}, Listed(restarted))
+        Assert.Equal({"00001", "00002"}, Listed(restarted))
         restarted.btIdentify.PerformClick()
         Assert.Equal("Fingerprint found as # 00001.", restarted.lbMessage.Text)
 
+        restarted.dgSavedData.CurrentCell = restarted.dgSavedData.Rows(0).Cells(0)
+        Answering(DialogResult.Yes, Sub() Choose(restarted, restarted.toolStripMenuDelRow))
+        restarted = Start()
+        Assert.Equal({"00002"}, Listed(restarted))
         Answering(DialogResult.Yes, Sub() Choose(restarted, restarted.toolStripMenuDelAll))
         Assert.Empty(Listed(Start()))
     End Sub

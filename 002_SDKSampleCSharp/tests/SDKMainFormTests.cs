@@ -123,12 +123,16 @@ namespace SDKSampleCSharp.Tests
         [Fact]
         public void EnrollNew_WithoutScanner_ReportsTheFailure()
         {
-            Environment.SetEnvironmentVariable("FINGER_SENSOR_DIR", null);
+            Touch(sensor, "whorl", "whorl", "whorl");
             SDKMainForm form = Start();
+            Press(form, "btEnrollNew");
+            Answering(DialogResult.Yes, () => Choose(form, "toolStripMenuDelAll"));
+            Environment.SetEnvironmentVariable("FINGER_SENSOR_DIR", null);
             List<string> shown = Answering(DialogResult.OK, () => Press(form, "btEnrollNew"));
 
             Assert.Contains("Failed to connect to USB scanner.", shown);
             Assert.Equal("Fingerprint capture failed.", Message(form));
+            Assert.Empty(Listed(form));
         }
 
         [Fact]
@@ -145,6 +149,9 @@ namespace SDKSampleCSharp.Tests
             AssertShows(Field<PictureBox>(form, "ptImage1").Image, 3);
             AssertShows(Field<PictureBox>(form, "ptImage3").Image, 5);
             AssertShows(Field<PictureBox>(Field<iScannerInterface.BioNetACS>(form, "bioNetACSIdentify"), "pbImage").Image, 6);
+            // No finger on the sensor.
+            Press(form, "btIdentify");
+            Assert.Equal("Fingerprint not found.", Message(form));
             Touch(sensor, "whorl");
             Press(form, "btIdentify");
             Assert.Equal("Fingerprint not found.", Message(form));
@@ -280,13 +287,19 @@ namespace SDKSampleCSharp.Tests
         public void SqlDatabase_KeepsEnrolledPrintsAcrossRestarts_UntilDeleted()
         {
             UseSqlDatabase();
-            Touch(sensor, "whorl", "whorl", "whorl", "whorl");
-            Press(Start(), "btEnrollNew");
+            Touch(sensor, "whorl", "whorl", "whorl", "arch", "arch", "arch", "whorl");
+            SDKMainForm form = Start();
+            Press(form, "btEnrollNew");
+            Press(form, "btEnrollNew");
             SDKMainForm restarted = Start();
-            Assert.Equal(new[] { "00001" }, Listed(restarted));
+            Assert.Equal(new[] { "00001", "00002" }, Listed(restarted));
             Press(restarted, "btIdentify");
             Assert.Equal("Fingerprint found as # 00001.", Message(restarted));
 
+            Grid(restarted).CurrentCell = Grid(restarted).Rows[0].Cells[0];
+            Answering(DialogResult.Yes, () => Choose(restarted, "toolStripMenuDelRow"));
+            restarted = Start();
+            Assert.Equal(new[] { "00002" }, Listed(restarted));
             Answering(DialogResult.Yes, () => Choose(restarted, "toolStripMenuDelAll"));
             Assert.Empty(Listed(Start()));
         }

@@ -99,7 +99,7 @@ Namespace BioNetACSLib
             End If
 
             ' This fills and returns the shared image field, so the next capture overwrites an
-            ' array the caller already holds.
+            ' array the caller already holds. A failed capture leaves it blank.
             _Capture(image, 0, 0)
             Return image
         End Function
@@ -177,18 +177,25 @@ Namespace BioNetACSLib
 
             Fire_EnrollStart()
 
+            ' A failed capture ends the enrollment as failed (result 0), with no further captures.
+            Dim captured As Boolean = True
             For ii As Integer = 0 To 2
-                _Capture(FingerImage(ii), ii, 2)
+                captured = captured AndAlso _Capture(FingerImage(ii), ii, 2)
             Next
 
             ' The native call fills FingerFeat(0..2). A result of -1 means three captures are not
             ' enough, so three more are taken.
-            enrollResult = BioNetACSDLL._Enroll_SingleTemplate(FingerImage(0), FingerImage(1), FingerImage(2), FingerFeat(0), FingerFeat(1), FingerFeat(2), featTmp(0))
+            If captured Then
+                enrollResult = BioNetACSDLL._Enroll_SingleTemplate(FingerImage(0), FingerImage(1), FingerImage(2), FingerFeat(0), FingerFeat(1), FingerFeat(2), featTmp(0))
+            End If
             If enrollResult = -1 Then
                 For ii As Integer = 3 To 5
-                    _Capture(FingerImage(ii), ii, 5)
+                    captured = captured AndAlso _Capture(FingerImage(ii), ii, 5)
                 Next
-                enrollResult = BioNetACSDLL._Enroll_MultiTemplate(FingerFeat(0), FingerFeat(1), FingerFeat(2), FingerImage(3), FingerImage(4), FingerImage(5), featTmp(0), featTmp(1))
+                enrollResult = 0
+                If captured Then
+                    enrollResult = BioNetACSDLL._Enroll_MultiTemplate(FingerFeat(0), FingerFeat(1), FingerFeat(2), FingerImage(3), FingerImage(4), FingerImage(5), featTmp(0), featTmp(1))
+                End If
                 If enrollResult > 0 Then
                     Dim i As Integer = 0
                     Dim j As Integer = 0
@@ -241,16 +248,21 @@ Namespace BioNetACSLib
             Return isOnSensor
         End Function
 
-        Private Sub _Capture(ByVal imageBuffer() As Byte, ByVal currentIndex As Integer, ByVal lastIndex As Integer)
+        ''' <summary>
+        ''' Returns True when an image was taken. The buffer is cleared first, so a failed capture
+        ''' leaves it blank, not holding an earlier image.
+        ''' </summary>
+        Private Function _Capture(ByVal imageBuffer() As Byte, ByVal currentIndex As Integer, ByVal lastIndex As Integer) As Boolean
             Dim status As Integer
             Dim blink = False
+            Array.Clear(imageBuffer, 0, imageBuffer.Length)
 
             ' Returns before CaptureStart, so no Start or End event fires. On every later path
             ' CaptureEnd fires, even if the device did not open or no finger was seen.
             If (BioNetACSDLL._GetDeviceStatus() <> 1) Then
                 'Can't get device status.
                 MessageBox.Show("Failed to connect to USB scanner.", "[Error]", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                Exit Sub
+                Return False
             End If
             Fire_CaptureStart(currentIndex)
 
@@ -304,18 +316,22 @@ Namespace BioNetACSLib
 
                 Next
 
-                If m_ChkBox_for_LED = True Then
-                    BioNetACSDLL._ControlLED(False, False, False)
+                ' A -1 read has already switched off and closed the device inside the loop.
+                If status <> -1 Then
+                    If m_ChkBox_for_LED = True Then
+                        BioNetACSDLL._ControlLED(False, False, False)
+                    End If
+                    BioNetACSDLL._ControlTOUCH(False)
                 End If
-                BioNetACSDLL._ControlTOUCH(False)
 
             End If
 
-            BioNetACSDLL._CloseNetAccessDevice()
+            If status <> -1 Then BioNetACSDLL._CloseNetAccessDevice()
             Cursor.Current = Cursors.Default
 
             Fire_CaptureEnd(currentIndex, imageBuffer)
-        End Sub
+            Return status > 1
+        End Function
 
         Sub SaveImage()
 

@@ -36,9 +36,9 @@ Class XMLEnrollDataStore
             End If
 
             Dim serializer As XmlSerializer = New XmlSerializer(GetType(System.Data.DataSet))
-            Dim writer As TextWriter = New StreamWriter(theDataSaveName)
-            serializer.Serialize(writer, ds)
-            writer.Close()
+            Using writer As TextWriter = New StreamWriter(theDataSaveName)
+                serializer.Serialize(writer, ds)
+            End Using
         Catch ex As Exception
             MessageBox.Show("Error saving data: " & ex.Message)
         End Try

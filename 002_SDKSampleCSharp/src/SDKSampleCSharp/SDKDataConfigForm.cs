@@ -87,11 +87,11 @@ namespace SDKSampleCSharp
                 case "XML file":
                     temp = "XMLfile";
                     break;
-                // With the placeholder selected, temp stays empty, and that value is still stored
-                // and saved below before the form closes.
+                // With the placeholder selected, the error is shown and the form stays open with
+                // the saved choice unchanged.
                 default:
                     MessageBox.Show("Application Error: Valid values are \"SQLdatabase\" and \"XMLfile");
-                    break;
+                    return;
             }
             // The static field lets the main form see the choice at once, and Settings.Save keeps
             // it for the next run.

@@ -136,7 +136,7 @@ namespace SDKSampleCSharp
 
                 // add the finger to the grid and save a reference
                 // to the row in the tag property of the grid row
-                string displayNumber = FormatFPNumber(nextFPNumber);
+                string displayNumber = FormatFPNumber(fpNumber);
                 dgSavedData.Rows.Add(displayNumber);
                 var newFPRow = dgSavedData.Rows[dgSavedData.Rows.Count - 1];
 
@@ -504,9 +504,14 @@ namespace SDKSampleCSharp
             var printRecord = fpRow.Tag as DataRow;
             if (printRecord != null)
             {
-                ptImage1.Image = CreateBitmap((byte[])printRecord["Image1"], m_raw1);
-                ptImage2.Image = CreateBitmap((byte[])printRecord["Image2"], m_raw2);
-                ptImage3.Image = CreateBitmap((byte[])printRecord["Image3"], m_raw3);
+                // As in CaptureEnd, each preview is kept in m_bmp1 to m_bmp3 and the one it
+                // replaces is disposed.
+                if (null != m_bmp1) { m_bmp1.Dispose(); }
+                if (null != m_bmp2) { m_bmp2.Dispose(); }
+                if (null != m_bmp3) { m_bmp3.Dispose(); }
+                ptImage1.Image = m_bmp1 = CreateBitmap((byte[])printRecord["Image1"], m_raw1);
+                ptImage2.Image = m_bmp2 = CreateBitmap((byte[])printRecord["Image2"], m_raw2);
+                ptImage3.Image = m_bmp3 = CreateBitmap((byte[])printRecord["Image3"], m_raw3);
             }
         }
 

@@ -71,7 +71,8 @@ namespace iScannerInterface
         public byte[] CaptureImage()
         {
             // Captures into the shared field buffer; each call overwrites the array returned by
-            // the previous call, so callers keeping an image must copy it.
+            // the previous call, so callers keeping an image must copy it. A failed capture leaves
+            // it blank.
             _Capture(image, 0, 0);
             return image;
         }
@@ -175,15 +176,18 @@ namespace iScannerInterface
             Fire_EnrollStart();
 
             //capture 과정을 반복하던 것을 풀어준, enroll 샘플 코드
+            // A failed capture ends the enrollment as failed (result 0), with no further captures.
+            bool captured = true;
             for (int capCnt = 0; capCnt < 3; capCnt++)
             {
                 // The third argument is the last capture index of this phase, passed only as
                 // progress context; captures 0 to 2 report 2, captures 3 to 5 report 5.
-                _Capture(FingerImage[capCnt], capCnt, 2);
+                captured = captured && _Capture(FingerImage[capCnt], capCnt, 2);
             }
             //1st _Capture를 거친 후, Enroll API로 단일 템플릿 등록 시도 
-            enrollResult = BioNetACSLib.BioNetACSDLL._Enroll_SingleTemplate(FingerImage[0], FingerImage[1],
-                FingerImage[2], FingerFeat[0], FingerFeat[1], FingerFeat[2], FingerTemp_FEAT[0]);
+            if (captured)
+                enrollResult = BioNetACSLib.BioNetACSDLL._Enroll_SingleTemplate(FingerImage[0], FingerImage[1],
+                    FingerImage[2], FingerFeat[0], FingerFeat[1], FingerFeat[2], FingerTemp_FEAT[0]);
             // A result of -1 means the three images were usable but not consistent enough for one
             // template, so three more captures are taken for a two-template enrollment; other
             // values of zero or below end enrollment as failed.
@@ -192,10 +196,12 @@ namespace iScannerInterface
                 //단일 템플릿 등록 실패시에는 3 장 이미지 추가로 Capture 수행 후 멀티 템플릿 등록 시도 
                 for (int capCnt = 3; capCnt < MAX_IMAGE; capCnt++)
                 {
-                    _Capture(FingerImage[capCnt], capCnt, MAX_IMAGE - 1);
+                    captured = captured && _Capture(FingerImage[capCnt], capCnt, MAX_IMAGE - 1);
                 }
-                enrollResult = BioNetACSLib.BioNetACSDLL._Enroll_MultiTemplate(FingerFeat[0], FingerFeat[1],
-                    FingerFeat[2], FingerImage[3], FingerImage[4], FingerImage[5], FingerTemp_FEAT[0], FingerTemp_FEAT[1]);
+                enrollResult = 0;
+                if (captured)
+                    enrollResult = BioNetACSLib.BioNetACSDLL._Enroll_MultiTemplate(FingerFeat[0], FingerFeat[1],
+                        FingerFeat[2], FingerImage[3], FingerImage[4], FingerImage[5], FingerTemp_FEAT[0], FingerTemp_FEAT[1]);
                 if (enrollResult > 0)
                 {
                     int Index = 0;
@@ -259,16 +265,20 @@ namespace iScannerInterface
         #endregion
 
         //지문 이미지 캡쳐, 기본적인 _Capture 과정
-        private void _Capture(byte[] Image, int currentIndex, int lastIndex)
+        // Returns true when an image was taken. The buffer is cleared first, so a failed capture
+        // leaves it blank, not holding an earlier image.
+        private bool _Capture(byte[] Image, int currentIndex, int lastIndex)
         {
             bool bChk = false;
+            int ret = 0;
+            Array.Clear(Image, 0, Image.Length);
 
             // Without a connected device this returns before CaptureStart, so neither capture
-            // event fires and the image buffer is left unchanged.
+            // event fires.
             if (BioNetACSLib.BioNetACSDLL._GetDeviceStatus() != 1)
             {
                 MessageBox.Show("Failed to connect to USB scanner.", "[Error]", MessageBoxButtons.OK, MessageBoxIcon.Error);
-                return;
+                return false;
             }
             Fire_CaptureStart(currentIndex);
 
@@ -280,8 +290,8 @@ namespace iScannerInterface
                     BioNetACSLib.BioNetACSDLL._ControlTOUCH(true);
                 }
                 // Polls the sensor at most 50 times, pumping messages between tries so the live
-                // image repaints; if no finger arrives in time the buffer keeps the last frame and
-                // CaptureEnd still fires.
+                // image repaints; if no finger arrives in time CaptureEnd still fires, and the
+                // capture counts as failed.
                 for (int i = 0; i < 50; ++i)
                 {
                     if (m_ChkBox_for_LED)
@@ -316,10 +326,8 @@ namespace iScannerInterface
                             }
                         }
                     }
-                    int ret = BioNetACSLib.BioNetACSDLL._GetNetAccessImage(Image);
+                    ret = BioNetACSLib.BioNetACSDLL._GetNetAccessImage(Image);
                     _LoadImage(Image);
-                    // A -1 read closes the device inside the loop; the close after the loop then
-                    // runs a second time for this path.
                     if (ret == -1)
                     {
                         if (m_ChkBox_for_LED)
@@ -337,15 +345,21 @@ namespace iScannerInterface
                     Application.DoEvents();
                 }
 
-                if (m_ChkBox_for_LED)
+                // A -1 read has already switched off and closed the device inside the loop.
+                if (ret != -1)
                 {
-                    BioNetACSLib.BioNetACSDLL._ControlLED(false, false, false);
+                    if (m_ChkBox_for_LED)
+                    {
+                        BioNetACSLib.BioNetACSDLL._ControlLED(false, false, false);
+                    }
+                    BioNetACSLib.BioNetACSDLL._ControlTOUCH(false);
                 }
-                BioNetACSLib.BioNetACSDLL._ControlTOUCH(false);
             }
-            BioNetACSLib.BioNetACSDLL._CloseNetAccessDevice();
+            if (ret != -1)
+                BioNetACSLib.BioNetACSDLL._CloseNetAccessDevice();
             Cursor.Current = Cursors.Default;
             Fire_CaptureEnd(currentIndex, Image);
+            return ret > 1;
         }
 
         public void SaveImage()
