@@ -54,21 +54,20 @@ Namespace BioNetACSLib
             End If
             Dim srcW As Integer = 0
             Dim srcH As Integer = 0
-            Dim row As Integer = 0
-            Dim col As Integer = 0
+            Dim src As Integer = 0
             Dim dst As Integer = 0
 
-            For srcH = 0 To 351 Step 1
-                For srcW = 0 To 287 Step 1
+            For srcH = 0 To Image_Height - 1
+                For srcW = 0 To Image_Width - 1
                     ' The raw index is Image_Height * x + y, so raw runs in columns of 352
                     ' samples. For x = 1, y = 0 the index is 352.
-                    row = Image_Height * srcW + srcH
-                    If row < raw.Length Then
-                        For j As Integer = 0 To 2 Step 1
+                    src = Image_Height * srcW + srcH
+                    If src < raw.Length Then
+                        For j As Integer = 0 To 2
                             ' The target mirrors both axes. raw(0) (x = 0, y = 0) lands at pixel 288 *
                             ' 351 + 287, whose three bytes start at 3 times that.
-                            col = 3 * (Image_Width * (Image_Height - 1 - srcH) + (Image_Width - 1 - srcW)) + j
-                            buf(col) = CType(Not raw(row), Byte)
+                            dst = 3 * (Image_Width * (Image_Height - 1 - srcH) + (Image_Width - 1 - srcW)) + j
+                            buf(dst) = Not raw(src)
                         Next
                     End If
                 Next
@@ -84,14 +83,14 @@ Namespace BioNetACSLib
             ' is 288 * 3 = 864 bytes per row of 24-bit pixels.
             m_bmp = New System.Drawing.Bitmap(Image_Width, Image_Height, Imaging.PixelFormat.Format24bppRgb)
             Dim bits As Imaging.BitmapData = m_bmp.LockBits(New Rectangle(0, 0, Image_Width, Image_Height), Imaging.ImageLockMode.WriteOnly, Imaging.PixelFormat.Format24bppRgb)
-            Marshal.Copy(buf, 0, bits.Scan0, 288 * 3 * Image_Height)
+            Marshal.Copy(buf, 0, bits.Scan0, Image_Width * 3 * Image_Height)
             m_bmp.UnlockBits(bits)
 
             Me.pbImage.Image = m_bmp
 
             ' Repaints now, because _Capture keeps the UI thread busy between polls.
             Me.Refresh()
-        End Sub 'LoadImage
+        End Sub '_LoadImage
 
         Function CaptureImage() As Byte()
             If DesignMode Then
@@ -189,8 +188,8 @@ Namespace BioNetACSLib
                 enrollResult = BioNetACSDLL._Enroll_SingleTemplate(FingerImage(0), FingerImage(1), FingerImage(2), FingerFeat(0), FingerFeat(1), FingerFeat(2), featTmp(0))
             End If
             If enrollResult = -1 Then
-                For ii As Integer = 3 To 5
-                    captured = captured AndAlso _Capture(FingerImage(ii), ii, 5)
+                For ii As Integer = 3 To MAX_IMAGE - 1
+                    captured = captured AndAlso _Capture(FingerImage(ii), ii, MAX_IMAGE - 1)
                 Next
                 enrollResult = 0
                 If captured Then
@@ -351,13 +350,13 @@ Namespace BioNetACSLib
             Dim j As Integer
             ' Six slots each for images and features, allocated once. Enroll fills them in place
             ' and never reallocates them.
-            ReDim Me.FingerImage(5)
-            For j = 0 To 5
+            ReDim Me.FingerImage(MAX_IMAGE - 1)
+            For j = 0 To MAX_IMAGE - 1
                 ReDim Me.FingerImage(j)(BioNetACSDLL._GetImgSize() - 1)
             Next
 
-            ReDim Me.FingerFeat(5)
-            For j = 0 To 5
+            ReDim Me.FingerFeat(MAX_FEATURE - 1)
+            For j = 0 To MAX_FEATURE - 1
                 ReDim Me.FingerFeat(j)(BioNetACSDLL._GetFeatSize() - 1)
             Next
         End Sub 'New
