@@ -261,8 +261,8 @@ Public Class SDKMainForm
         Dim i As Integer = 0
         Dim j As Integer = 0
 
-        Dim qq As Integer = 0
-        Dim p As Integer = 0
+        Dim src As Integer = 0
+        Dim dst As Integer = 0
         Dim m As Integer = 0
 
         Do While (j <= Image_Height - 1)
@@ -271,14 +271,14 @@ Public Class SDKMainForm
 
                 ' The source image is read column by column: column i holds 352 consecutive bytes,
                 ' so the input must hold at least 288 * 352 = 101376 bytes.
-                qq = ((Image_Height * i) + j)
+                src = ((Image_Height * i) + j)
                 m = 0
                 Do While (m <= 2)
-                    p = 3 * ((Image_Width * ((Image_Height - 1) - j)) + ((Image_Width - 1) - i)) + m
+                    dst = 3 * ((Image_Width * ((Image_Height - 1) - j)) + ((Image_Width - 1) - i)) + m
                     ' Not on a Byte inverts it (255 - value), so a 0 becomes 255 and a 200 becomes
                     ' 55. The target index runs j and i backwards, which flips the image both
                     ' vertically and horizontally.
-                    buf1(p) = CByte(Not tmpImage(qq))
+                    buf1(dst) = Not tmpImage(src)
                     m += 1
                 Loop
                 i += 1
@@ -401,10 +401,7 @@ Public Class SDKMainForm
     ''' </summary>
     ''' <returns>Path to App Data</returns>
     Private Shared Function DataSavePath() As String
-        Dim sCurDirectory As String
-
-        sCurDirectory = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\QuaroBex"
-        Return sCurDirectory
+        Return System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\QuaroBex"
     End Function
 
     Private Sub SDKMainForm_Load(ByVal sender As Object, ByVal e As EventArgs)
@@ -537,9 +534,8 @@ Public Class SDKMainForm
         btIdentify.Enabled = True
         ' Worked numbers: capCount 3 gives 3, and capCount 6 gives 0.
         Dim captureID As Integer = capCount Mod 6
-        Dim enrollFeature As Byte() = Nothing
         'Get enrolled finger feature     
-        enrollFeature = bioNetACSEnroll.GetFeat(captureID)
+        Dim enrollFeature As Byte() = bioNetACSEnroll.GetFeat(captureID)
 
         '// this routine can be replaced with new finger store routine.
         AddFinger(enrollFeature)
