@@ -134,10 +134,7 @@ namespace iScannerInterface
         //Feature 매칭 결과 (int)
         public int CompareFeature9052vs9052(byte[] pOne9052, byte[] pTwo9052)
         {
-            int verify_score = 0;
-            verify_score = BioNetACSLib.BioNetACSDLL._CompareFt9052vs9052(pOne9052, pTwo9052);
-
-            return verify_score;
+            return BioNetACSLib.BioNetACSDLL._CompareFt9052vs9052(pOne9052, pTwo9052);
         }
 
         //이미지로부터 Feature 추출
@@ -267,11 +264,11 @@ namespace iScannerInterface
         //지문 이미지 캡쳐, 기본적인 _Capture 과정
         // Returns true when an image was taken. The buffer is cleared first, so a failed capture
         // leaves it blank, not holding an earlier image.
-        private bool _Capture(byte[] Image, int currentIndex, int lastIndex)
+        private bool _Capture(byte[] imageBuffer, int currentIndex, int lastIndex)
         {
-            bool bChk = false;
+            bool blink = false;
             int ret = 0;
-            Array.Clear(Image, 0, Image.Length);
+            Array.Clear(imageBuffer, 0, imageBuffer.Length);
 
             // Without a connected device this returns before CaptureStart, so neither capture
             // event fires.
@@ -298,9 +295,9 @@ namespace iScannerInterface
                     {
                         if (m_CheckBlink == true)
                         {
-                            // With blinking enabled this branch only runs when bChk is set, and
-                            // bChk is never set in this method.
-                            if (bChk == true)
+                            // With blinking enabled this branch only runs when blink is set, and
+                            // blink is never set in this method.
+                            if (blink == true)
                             {
                                 // Odd iterations switch the LED on and even ones off, so the LED
                                 // blinks once per two polls while waiting.
@@ -326,8 +323,8 @@ namespace iScannerInterface
                             }
                         }
                     }
-                    ret = BioNetACSLib.BioNetACSDLL._GetNetAccessImage(Image);
-                    _LoadImage(Image);
+                    ret = BioNetACSLib.BioNetACSDLL._GetNetAccessImage(imageBuffer);
+                    _LoadImage(imageBuffer);
                     if (ret == -1)
                     {
                         if (m_ChkBox_for_LED)
@@ -358,7 +355,7 @@ namespace iScannerInterface
             if (ret != -1)
                 BioNetACSLib.BioNetACSDLL._CloseNetAccessDevice();
             Cursor.Current = Cursors.Default;
-            Fire_CaptureEnd(currentIndex, Image);
+            Fire_CaptureEnd(currentIndex, imageBuffer);
             return ret > 1;
         }
 
