@@ -228,8 +228,7 @@ namespace SDKSampleCSharp
         private string FormatFPNumber(int fpNumber)
         {
             // 42 becomes "00042". Numbers longer than five digits are left at full length.
-            string strFpNumber = fpNumber.ToString().PadLeft(5, '0');
-            return strFpNumber;
+            return fpNumber.ToString().PadLeft(5, '0');
         }
 
         private void AddFinger(byte[] enrollFeature)
@@ -346,15 +345,15 @@ namespace SDKSampleCSharp
 
         private Bitmap CreateBitmap(byte[] rawImage, byte[] rawData)
         {
-            byte[] regularRaw = BioNetACSLib.BioNetACSDLL._RotateImage(rawImage, true);
+            byte[] upright = BioNetACSLib.BioNetACSDLL._RotateImage(rawImage, true);
             int iRawIndex = 0;
             // The image is 288 × 352 = 101376 gray bytes. Each byte is written three times as
             // blue, green and red, so rawData must hold at least 304128 bytes.
             for (int i = 0; i < 101376; i++)
             {
-                rawData[iRawIndex++] = regularRaw[i];
-                rawData[iRawIndex++] = regularRaw[i];
-                rawData[iRawIndex++] = regularRaw[i];
+                rawData[iRawIndex++] = upright[i];
+                rawData[iRawIndex++] = upright[i];
+                rawData[iRawIndex++] = upright[i];
             }
 
             // Stride 864 is 288 pixels × 3 bytes, a multiple of 4 as GDI+ requires. The pixels are
