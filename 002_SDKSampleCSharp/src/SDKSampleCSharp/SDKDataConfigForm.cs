@@ -15,7 +15,7 @@ namespace SDKSampleCSharp
     {
         public SDKDataConfigForm()
         {
-            String strTest = SDKMainForm.strDataStorageValue;
+            String dataStorageValue = SDKMainForm.strDataStorageValue;
             //
             // Required for Windows Form Designer support
             //
@@ -26,7 +26,7 @@ namespace SDKSampleCSharp
             // other value, including an empty one, selects the placeholder at index 0. This runs
             // after InitializeComponent so the combo exists, and the index change raises
             // SelectedIndexChanged to set visibility and labels.
-            switch (strTest)
+            switch (dataStorageValue)
             {
                 case "SQLdatabase":
                     comboDataStorage.SelectedIndex = 1;
@@ -76,16 +76,16 @@ namespace SDKSampleCSharp
 
         private void btnSave_Click(object sender, System.EventArgs e)
         {
-            String temp = "";             
+            String newDataStorageValue = "";             
             // Maps the display text back to the tokens the constructor reads, so both sets of
             // strings must be changed together.
             switch (comboDataStorage.Text)
             {
                 case "SQL database":
-                    temp = "SQLdatabase";
+                    newDataStorageValue = "SQLdatabase";
                     break;
                 case "XML file":
-                    temp = "XMLfile";
+                    newDataStorageValue = "XMLfile";
                     break;
                 // With the placeholder selected, the error is shown and the form stays open with
                 // the saved choice unchanged.
@@ -95,8 +95,8 @@ namespace SDKSampleCSharp
             }
             // The static field lets the main form see the choice at once, and Settings.Save keeps
             // it for the next run.
-            SDKMainForm.strDataStorageValue = temp;
-            SDKSampleCSharp.Properties.Settings.Default.DataStorageValue = temp;
+            SDKMainForm.strDataStorageValue = newDataStorageValue;
+            SDKSampleCSharp.Properties.Settings.Default.DataStorageValue = newDataStorageValue;
             SDKSampleCSharp.Properties.Settings.Default.Save();
             this.Close();
         }
